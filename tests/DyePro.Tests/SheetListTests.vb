@@ -3,13 +3,6 @@ Imports DyePro
 ''' <summary>The start and the sheet list ProcessFrm: search, tint, delete, close.</summary>
 Public Class SheetListTests
 
-    Private Shared Function OpenList() As ProcessFrm
-        Dim f As New ProcessFrm
-        f.Show()
-        WaitFor(Function() f.Label5.Text.StartsWith("查询完成"))
-        Return f
-    End Function
-
     Private Shared Function Search(ByVal f As ProcessFrm, ByVal kind As RadioButton, Optional ByVal cus As String = "", Optional ByVal text As String = "") As String
         kind.Checked = True
         f.txt_cus.Text = cus

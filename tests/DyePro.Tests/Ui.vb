@@ -111,6 +111,14 @@ Friend Module Ui
         Return Sub(f) steps(Assert.IsType(Of T)(f))
     End Function
 
+    ''' <summary>Opens the sheet list as Main does and waits for the timer's first search.</summary>
+    Friend Function OpenList() As DyePro.ProcessFrm
+        Dim f As New DyePro.ProcessFrm
+        f.Show()
+        WaitFor(Function() f.Label5.Text.StartsWith("查询完成"))
+        Return f
+    End Function
+
     ''' <summary>Lets the forms work until the condition holds (20 seconds at most).</summary>
     Friend Sub WaitFor(ByVal condition As Func(Of Boolean))
         Dim until As Date = Now.AddSeconds(20)
