@@ -15,20 +15,25 @@ Friend Module Ui
     Private ReadOnly seen As New HashSet(Of Form)
     Private failure As Exception
 
-    ''' <summary>Runs the program's script, which starts the database afresh, then signs in as Main does.</summary>
-    Friend Sub Start(Optional ByVal user As String = "admin")
+    ''' <summary>Runs the program's script, which starts the database afresh, then signs in as admin.</summary>
+    Friend Sub Start()
         cnnstr = DyePro.My.MySettings.Default.cnnstring
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.File.Exists(IO.Path.Combine(dir, "src", "DyePro.sql"))
             dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c))
         Loop
         Sql(IO.File.ReadAllText(IO.Path.Combine(dir, "src", "DyePro.sql")))
+        SignIn("admin")
+        Messages.Clear()
+    End Sub
+
+    ''' <summary>Fills the users table of a new DBset with the user's row, as Main does.</summary>
+    Friend Sub SignIn(ByVal user As String)
         DBset = New DataSet
         Using da As New SqlDataAdapter("select * from users where UserName=@UserName", cnnstr)
             da.SelectCommand.Parameters.AddWithValue("@UserName", user)
             da.Fill(DBset, "users")
         End Using
-        Messages.Clear()
     End Sub
 
     ''' <summary>Runs a statement with parameters @p0, @p1 ... and returns its first value.</summary>
@@ -54,43 +59,41 @@ Friend Module Ui
     ''' A window with no handler left is closed and fails the test, as does a handler not used.
     ''' </summary>
     Friend Sub Answer(ByVal action As Action, ByVal ParamArray handlers() As Action(Of Form))
-        Dim timer As Timer = Nothing
-        If pending.Count = 0 Then
-            failure = Nothing
-            timer = New Timer With {.Interval = 50}
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End If
+        ' A timer of its own: Mono does not tick a timer again while its handler runs.
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, AddressOf Tick
+        timer.Start()
+        If pending.Count = 0 Then failure = Nothing
         seen.UnionWith(Application.OpenForms.Cast(Of Form))
         pending.Push(New Queue(Of Action(Of Form))(handlers))
         Try
             action()
         Finally
             Dim left As Integer = pending.Pop().Count
-            If timer IsNot Nothing Then timer.Dispose()
+            timer.Dispose()
             If failure IsNot Nothing Then Throw New Exception("A window's handler failed", failure)
             Assert.True(left = 0, left & " expected window(s) did not open")
         End Try
     End Sub
 
+    ' Only the newest window is answered: one whose Load shows another is visible already.
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.InvokeRequired OrElse Not f.Visible OrElse seen.Contains(f) Then Continue For
-            If pending.Count = 0 OrElse pending.Peek().Count = 0 Then
-                If Not f.Modal Then Continue For
-                seen.Add(f)
-                failure = If(failure, New Exception("Unexpected window: " & f.Text & " " & MessageOf(f)))
-                f.Close()
-                Continue For
-            End If
+        Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(w) Not w.InvokeRequired AndAlso w.Visible AndAlso Not seen.Contains(w))
+        If f Is Nothing Then Exit Sub
+        If pending.Count = 0 OrElse pending.Peek().Count = 0 Then
+            If Not f.Modal Then Exit Sub
+            failure = If(failure, New Exception("Unexpected window: " & f.Text & " " & MessageOf(f)))
             seen.Add(f)
-            Try
-                pending.Peek().Dequeue()(f)
-            Catch ex As Exception
-                failure = If(failure, ex)
-                f.Close()
-            End Try
-        Next
+            f.Close()
+            Exit Sub
+        End If
+        seen.Add(f)
+        Try
+            pending.Peek().Dequeue()(f)
+        Catch ex As Exception
+            failure = If(failure, ex)
+            f.Close()
+        End Try
     End Sub
 
     Private Function MessageOf(ByVal f As Form) As String
