@@ -10,8 +10,6 @@ for ((i = 0; i < ${#args[@]}; i++)); do
     [[ ${args[i]} == --port ]] && port=${args[i + 1]}
 done
 log=/tmp/sqlserver-standin-$port.log
-exec 9>"/tmp/sqlserver-standin-$port.lock"
-flock -w 300 9 # one start at a time
 
 listening() { (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; }
 
@@ -28,7 +26,7 @@ fi
 cd "$here"
 dotnet build -c Release -nologo -v q -clp:ErrorsOnly >/tmp/sqlserver-standin-build.log 2>&1 \
     || { cat /tmp/sqlserver-standin-build.log >&2; exit 1; }
-nohup dotnet bin/Release/net10.0/SqlServer.dll --script "$here/../../src/DyePro.sql" "$@" >"$log" 2>&1 9>&- &
+nohup dotnet bin/Release/net10.0/SqlServer.dll --script "$here/../../src/DyePro.sql" "$@" >"$log" 2>&1 &
 for _ in $(seq 1 120); do
     if listening; then
         echo "SQL Server stand-in listening on 127.0.0.1:$port (log $log)"
