@@ -38,10 +38,10 @@ CREATE TABLE DP_ProcessDetail (
     Unit nvarchar(10) NULL
 );
 
--- Pick lists; mark 3 holds the process step names.
+-- Pick lists; mark 3 holds the process step names (the step-name adapter inserts no mark).
 CREATE TABLE DP_Selections (
     ID int IDENTITY(1,1) PRIMARY KEY,
-    mark int NULL,
+    mark int NULL DEFAULT 3,
     selectedindex int NULL,
     selectedname nvarchar(30) NULL
 );

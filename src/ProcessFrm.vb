@@ -112,8 +112,7 @@ Public Class ProcessFrm
         Dim cnt As Integer = 0
         Dim Frm As New About
 
-        ' The count covers both sheet types together. With 50 sheets saved a new one is still
-        ' allowed; from 51 it is refused.
+        ' The count covers both sheet types together. With 50 sheets saved a new one is refused.
         If isexpired() <= 0 Then
             Using cnn As New SqlConnection(getcnnstr)
                 Using cmd As New SqlCommand("select count(*) from DP_Process where FormCategory<>0", cnn)
@@ -122,7 +121,7 @@ Public Class ProcessFrm
                 End Using
             End Using
 
-            If cnt > 50 Then
+            If cnt >= 50 Then
                 MsgBox("系统未注册或已过期，最多输入50张工艺单或加修单", MsgBoxStyle.Exclamation, "提示")
                 Frm.ShowDialog()
                 Exit Sub
@@ -260,7 +259,7 @@ Public Class ProcessFrm
                 End Using
             End Using
 
-            If cnt > 50 Then
+            If cnt >= 50 Then
                 MsgBox("系统未注册或已过期，最多输入50张工艺单或加修单", MsgBoxStyle.Exclamation, "提示")
                 Frm.ShowDialog()
                 Exit Sub

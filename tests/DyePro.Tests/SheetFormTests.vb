@@ -71,15 +71,15 @@ Public Class SheetFormTests
     End Sub
 
     <Fact>
-    Public Sub MoreThan50SheetsAreRefusedBeforeRecipeAddOpens()
+    Public Sub A51stSheetIsRefusedBeforeRecipeAddOpens()
         Start()
-        For i As Integer = 1 To 50
+        For i As Integer = 1 To 49
             AddSheet(1 + i Mod 2, Month & i.ToString("0000"), Today)
         Next
         Using f As ProcessFrm = OpenList()
-            ' 50 sheets stored: a new one may still be made.
+            ' 49 sheets stored: the 50th may still be made.
             Answer(Sub() f.btn_add1.PerformClick(), [On](Of Process_add_Search)(Sub(s) s.Button2.PerformClick()))
-            AddSheet(1, Month & "0051", Today)
+            AddSheet(1, Month & "0050", Today)
             For Each button As Button In {f.btn_add1, f.btn_add2}
                 Answer(Sub() button.PerformClick(), Reply("OK"), [On](Of About)(Sub(a) a.btn_ok.PerformClick()))
             Next

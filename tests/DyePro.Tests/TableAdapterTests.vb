@@ -7,10 +7,13 @@ Public Class TableAdapterTests
     <Fact>
     Public Sub ProcStepNamesAreTheSelectionsOfMark3()
         Start()
+        Dim adapter As New ProcStepNameTableAdapter
         Dim table As New DyeDb.ProcStepNameDataTable
-        Assert.Equal(6, New ProcStepNameTableAdapter().Fill(table))
+        Assert.Equal(6, adapter.Fill(table))
         Assert.Equal("前处理", table.Rows(0)("ProcName"))
-        Assert.Equal(6, table.Rows(5)("id"))
+        Assert.Equal(1, adapter.Insert(7, "烘干"))
+        Assert.Equal(7, adapter.Fill(table))
+        Assert.Equal("7烘干", table.Rows(6)("id") & table.Rows(6)("ProcName"))
     End Sub
 
     <Fact>
