@@ -7,8 +7,7 @@ Public Class PrintTests
     <Fact>
     Public Sub PrintShowsTheSheetAndItsLinesOnOnePage()
         Start()
-        Dim id As Integer = AddSheet(2, "26120002", Today, "汗布T恤")
-        Sql("insert into DP_ProcessDetail (ProcId, StepName, DyeName, Dosage, Unit) select @p0, StepName, DyeName, Dosage, Unit from DP_ProcessDetail where ProcId=1 order by ID", id)
+        AddSheetWithLines(2, "26120002", "汗布T恤")
         Using f As ProcessFrm = OpenList()
             f.RadioButton2.Checked = True
             f.btn_search.PerformClick()

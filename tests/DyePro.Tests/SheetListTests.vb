@@ -74,12 +74,6 @@ Public Class SheetListTests
         End Using
     End Sub
 
-    Private Shared Function AddSheetWithLines() As Integer
-        Dim id As Integer = AddSheet(1, "26120001", Today)
-        Sql("insert into DP_ProcessDetail (ProcId, StepName, DyeName, Dosage, Unit) select @p0, StepName, DyeName, Dosage, Unit from DP_ProcessDetail where ProcId=1", id)
-        Return id
-    End Function
-
     Private Shared Function Stored(ByVal id As Integer) As String
         Return Sql("select count(*) from DP_Process where ProcId=@p0", id) & "/" & Sql("select count(*) from DP_ProcessDetail where ProcId=@p0", id)
     End Function
@@ -87,7 +81,7 @@ Public Class SheetListTests
     <Fact>
     Public Sub DeleteRemovesTheSheetAndItsLinesOnlyWhenConfirmed()
         Start()
-        Dim id As Integer = AddSheetWithLines()
+        Dim id As Integer = AddSheetWithLines(1, "26120001")
         Using f As ProcessFrm = OpenList()
             Answer(Sub() f.btn_del.PerformClick(), Reply("No"))
             Assert.Equal("1/4", Stored(id))
@@ -102,7 +96,7 @@ Public Class SheetListTests
     <Fact>
     Public Sub AFailedDeleteRollsBackAndKeepsTheRow()
         Start()
-        Dim id As Integer = AddSheetWithLines()
+        Dim id As Integer = AddSheetWithLines(1, "26120001")
         ' Another table's reference makes the second delete fail after the lines are gone.
         Sql("create table DP_Hold (ProcId int references DP_Process (ProcId)); insert into DP_Hold values (@p0)", id)
         Try

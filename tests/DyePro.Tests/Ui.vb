@@ -54,6 +54,13 @@ Friend Module Ui
                         category, formNo, day, If(prodName, DBNull.Value)))
     End Function
 
+    ''' <summary>Stores such a sheet, dated today, with a copy of recipe 1's four detail lines.</summary>
+    Friend Function AddSheetWithLines(ByVal category As Integer, ByVal formNo As String, Optional ByVal prodName As Object = Nothing) As Integer
+        Dim id As Integer = AddSheet(category, formNo, Today, prodName)
+        Sql("insert into DP_ProcessDetail (ProcId, StepName, DyeName, Dosage, Unit) select @p0, StepName, DyeName, Dosage, Unit from DP_ProcessDetail where ProcId=1 order by ID", id)
+        Return id
+    End Function
+
     ''' <summary>
     ''' Runs the action; each window that opens on this thread meanwhile goes to the next handler.
     ''' A window with no handler left is closed and fails the test, as does a handler not used.
