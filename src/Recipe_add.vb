@@ -20,15 +20,17 @@ Public Class Recipe_add
             Exit Sub
         End If
 
-        Dim frm As New Process_add_Search
-        If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Me.Close()
-            Exit Sub
-        End If
+        ' The chooser is disposed here once read, so that the finalizer never disposes it.
+        Using frm As New Process_add_Search
+            If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                Me.Close()
+                Exit Sub
+            End If
+            SrcProcid = frm.ReturnProcID
+        End Using
 
         ' The source row becomes the new sheet in the form, only as an edit buffer.
-        SrcProcid = frm.ReturnProcID
         ProcessTableAdapter.FillByProcID(DyeDb.Process, SrcProcid)
         Dim row As DataRow = DyeDb.Process.Rows(0)
         row("FormCategory") = P_FormCateGory

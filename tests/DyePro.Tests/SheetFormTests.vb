@@ -9,14 +9,25 @@ Public Class SheetFormTests
         Return Sql("select count(*) from DP_ProcessDetail d join DP_Process p on p.ProcId=d.ProcId where p.FormNo=@p0", formNo)
     End Function
 
+    ' Finalizes the windows let go so far, as a collection in the program would, then searches again.
+    Private Shared Sub CollectAndSearch(ByVal f As ProcessFrm)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        GC.Collect()
+        f.btn_search.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub NewSheetsAreMadeFromARecipeOrARecentSheetWithTheNextNumber()
         Start()
         AddSheet(1, Month & "0001", Today.AddDays(-1))
+        ' The chooser is disposed once Recipe_add has read it, not left to the finalizer.
+        Dim choosersDisposed As Integer = 0
         Using f As ProcessFrm = OpenList()
             f.RadioButton3.Checked = True
             Answer(Sub() f.btn_add1.PerformClick(),
                    [On](Of Process_add_Search)(Sub(s)
+                                                   AddHandler s.Disposed, Sub() choosersDisposed += 1
                                                    s.Text1.Text = "C1001"
                                                    s.btn_search.PerformClick()
                                                    s.TabControl1.SelectedIndex = 0
@@ -29,10 +40,13 @@ Public Class SheetFormTests
                                        End Sub))
             Assert.Equal(Month & "0002L88工艺单", f.ProcessBindingSource.Current("FormNo") & f.ProcessBindingSource.Current("DyeLotNo") & f.ProcessBindingSource.Current("FormName"))
             Assert.Equal(CLng(4), CLng(Lines(Month & "0002")))
+            Assert.Equal(1, choosersDisposed)
+            CollectAndSearch(f)
 
             ' A repair sheet made from the sheet just saved, chosen on the tab of recent sheets.
             Answer(Sub() f.btn_add2.PerformClick(),
                    [On](Of Process_add_Search)(Sub(s)
+                                                   AddHandler s.Disposed, Sub() choosersDisposed += 1
                                                    s.Text2.Text = "L88"
                                                    s.btn_search.PerformClick()
                                                    s.btn_select.PerformClick()
@@ -43,7 +57,9 @@ Public Class SheetFormTests
                                        End Sub))
             Assert.Equal(Month & "0003加修单", f.ProcessBindingSource.Current("FormNo") & f.ProcessBindingSource.Current("FormName"))
             Assert.Equal(CLng(4), CLng(Lines(Month & "0003")))
+            Assert.Equal(2, choosersDisposed)
             WaitFor(Function() f.Grid1.CurrentRow.DefaultCellStyle.BackColor = Color.FromArgb(250, 250, 230))
+            CollectAndSearch(f)
         End Using
     End Sub
 

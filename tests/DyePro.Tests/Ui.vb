@@ -78,6 +78,8 @@ Friend Module Ui
         Finally
             Dim left As Integer = pending.Pop().Count
             timer.Dispose()
+            ' Closed windows are let go, so that they become garbage as in the program.
+            If pending.Count = 0 Then seen.Clear()
             If failure IsNot Nothing Then Throw New Exception("A window's handler failed", failure)
             Assert.True(left = 0, left & " expected window(s) did not open")
         End Try
