@@ -4,6 +4,15 @@ Imports DyePro
 ''' <summary>打印: the print form Prt_Proc opened from the sheet list.</summary>
 Public Class PrintTests
 
+    ''' <summary>The completed jobs of the printer stand-in's queue DyePro, as id and size in bytes.</summary>
+    Private Shared Function CompletedJobs() As Dictionary(Of String, Long)
+        Dim info As New Diagnostics.ProcessStartInfo("lpstat", "-W completed -o DyePro") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using lpstat As Diagnostics.Process = Diagnostics.Process.Start(info)
+            Dim lines() As String = lpstat.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Return lines.Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)).ToDictionary(Function(c) c(0), Function(c) CLng(c(2)))
+        End Using
+    End Function
+
     <Fact>
     Public Sub PrintShowsTheSheetAndItsLinesOnOnePage()
         Start()
@@ -19,6 +28,10 @@ Public Class PrintTests
                                          p.PrintDocument1.PrintController = preview
                                          p.PrintDocument1.Print()
                                          Assert.Single(preview.GetPreviewPageInfo())
+                                         ' The form's own 打印 hands the page to the printer, where the job completes.
+                                         Dim before As Dictionary(Of String, Long) = CompletedJobs()
+                                         p.btn_prt.PerformClick()
+                                         WaitFor(Function() CompletedJobs().Any(Function(j) Not before.ContainsKey(j.Key) AndAlso j.Value > 0))
                                          p.btn_close.PerformClick()
                                      End Sub))
         End Using
