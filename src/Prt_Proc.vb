@@ -27,6 +27,11 @@ Public Class Prt_Proc
         Dim x As Single = e.MarginBounds.Left
         Dim y As Single = e.MarginBounds.Top
         Dim w As Single = e.MarginBounds.Width
+        ' Mono sets a printer page's text in points, whatever the page unit, so that page is drawn in points, scaled to hundredths of an inch.
+        If Not PrintDocument1.PrintController.IsPreview Then
+            g.PageUnit = GraphicsUnit.Point
+            g.ScaleTransform(0.72!, 0.72!)
+        End If
 
         Using ftitle As New Font("宋体", 18.0!, FontStyle.Bold), f As New Font("宋体", 10.5!), center As New StringFormat, middle As New StringFormat
             center.Alignment = StringAlignment.Center
