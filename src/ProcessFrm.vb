@@ -32,8 +32,8 @@ Public Class ProcessFrm
 
 
     ''' <summary>
-    ''' Shows the wait window on its own thread while cx() runs on this one. Setting waitfrm_exit
-    ''' tells that window to close, and Join waits until it has.
+    ''' Shows the wait window on its own thread while cx() runs on this one. Setting waitfrm_exit,
+    ''' also when cx() fails, tells that window to close, and Join waits until it has.
     ''' </summary>
     Public Function startcx()
         Dim t1 As Threading.Thread
@@ -45,10 +45,12 @@ Public Class ProcessFrm
 
         Threading.Thread.Sleep(0)
 
-        cx()
-
-        waitfrm_exit = True
-        t1.Join()
+        Try
+            cx()
+        Finally
+            waitfrm_exit = True
+            t1.Join()
+        End Try
 
         Return 0
     End Function

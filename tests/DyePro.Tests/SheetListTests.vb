@@ -58,6 +58,10 @@ Public Class SheetListTests
             f.DateTimePicker1.Value = #8/1/2026#
             Search(f, f.RadioButton3)
             Assert.Equal({"配方", "配方", "配方", "工艺单", "工艺单", "加修单"}, f.Grid1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("col_FormName").Value)))
+            ' A search the database cannot answer fails, and its wait window still closes.
+            f.ProcessTableAdapter.Connection.ConnectionString = "Data Source=127.0.0.1,1;Connect Timeout=2"
+            Assert.ThrowsAny(Of SqlClient.SqlException)(Sub() f.btn_search.PerformClick())
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(w) w.InvokeRequired)
         End Using
     End Sub
 
