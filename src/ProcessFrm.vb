@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 
 Public Class ProcessFrm
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles btn_close.Click
+    Private Sub btn_close_Click(sender As Object, e As EventArgs) Handles btn_close.Click
         Me.Close()
     End Sub
 
@@ -38,7 +38,6 @@ Public Class ProcessFrm
     Public Function startcx()
         Dim t1 As Threading.Thread
         t1 = New Threading.Thread(Sub() showprogressbar("正在获取数据，请稍候", False))
-        Dim k As Integer
 
         waitfrm_exit = False
         t1.Start()
@@ -110,7 +109,7 @@ Public Class ProcessFrm
     End Sub
 
 
-    Private Sub btn_edit_Click(sender As Object, e As EventArgs) Handles btn_add1.Click
+    Private Sub btn_add1_Click(sender As Object, e As EventArgs) Handles btn_add1.Click
         Dim cnt As Integer = 0
         Dim Frm As New About
 
