@@ -19,7 +19,7 @@ Public Class Process_add_Search
             _ReturnProcID = value
         End Set
     End Property
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_select.Click
+    Private Sub btn_select_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_select.Click
         ' An empty grid has no current row, so reading Procid below would fail.
         If Me.TabControl1.SelectedIndex = 0 Then
             If Me.Grid1.RowCount = 0 Then
@@ -52,7 +52,7 @@ Public Class Process_add_Search
         Me.RecListTableAdapter.Connection.ConnectionString = getcnnstr()
         Me.ProcessTableAdapter.Connection.ConnectionString = cnnstr
         ' The grids are filled on open only when the colour number was set before the form loaded.
-        If isnull({Me.Text1.Text, ""}) <> "" Then
+        If isnull(Me.Text1.Text, "") <> "" Then
             Me.RecListTableAdapter.FillByColorNo(Me.DyeDb.RecList, "%" & Me.Text1.Text.Trim & "%")
             Me.ProcessTableAdapter.FillByColorNoTop20(Me.DyeDb.Process, "%", "%", "%" & Me.Text1.Text.Trim & "%", "%")
         End If
@@ -62,7 +62,7 @@ Public Class Process_add_Search
     Private Sub search_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_search.Click
         ' Lot and sheet number exist only on process sheets. When either is entered, the recipe
         ' list is refilled with an empty pattern instead of the colour and customer filter.
-        If isnull({Me.Text2.Text, ""}) = "" And isnull({Me.Text3.Text, ""}) = "" Then
+        If isnull(Me.Text2.Text, "") = "" And isnull(Me.Text3.Text, "") = "" Then
             Me.RecListTableAdapter.FillByColorNoCusName(Me.DyeDb.RecList, "%" & Me.Text1.Text.Trim & "%", "%" & Me.Text4.Text.Trim & "%")
         Else
             Me.RecListTableAdapter.FillByColorNo(Me.DyeDb.RecList, "")
